@@ -36,7 +36,7 @@
     ''' </summary>
     Public Overrides Sub Install(ByVal stateSaver As System.Collections.IDictionary)
         Dim strAgvisa32 As String
-        Dim strName As String = "L.02.01.00"
+        Dim strMinimumVersion As String = "L.02.01.00"
 
         MyBase.Install(stateSaver)
 
@@ -55,7 +55,7 @@
 
         ' Compares the version strings as text, character by character, not as numbers. Any
         ' FileVersion that sorts before "L.02.01.00" triggers the upgrade warning.
-        If info.FileVersion < strName Then
+        If info.FileVersion < strMinimumVersion Then
             MsgBox("It is recommended that you upgrade your version of the Agilent IO Libraries to version L.02.01 or later.", MsgBoxStyle.Exclamation, "Agilent IO Libraries")
             Return
         End If
